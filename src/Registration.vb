@@ -1,4 +1,4 @@
-Module Registration
+Public Module Registration
 
 
     Function CreateHardwareID(ByVal ProdName As String, ByVal ProdVersion As String)
