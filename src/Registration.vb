@@ -74,32 +74,32 @@ Public Module Registration
     End Function
 
     Function DecodeHardwareID(ByVal HardwareID As String, ByVal VersionNUmber As String)
-        Dim x As String = ""
+        Dim Code As String = ""
         Dim i As Integer
         Dim l As Integer
         ' Divides by the first two version digits twice. Example: ID 144000 with version "12"
         ' gives 12000, then 1000.
-        x = Val(HardwareID) / Val(VersionNUmber.Substring(0, 2))
-        x = Val(x) / Val(VersionNUmber.Substring(0, 2))
-        l = x.Length
+        Code = Val(HardwareID) / Val(VersionNUmber.Substring(0, 2))
+        Code = Val(Code) / Val(VersionNUmber.Substring(0, 2))
+        l = Code.Length
         i = 0
         Do Until l = i
             ' Only the first decimal point is removed, so any fractional digits are joined onto
             ' the whole part.
-            If x.Substring(i, 1) = "." Then
-                x = x.Remove(i, 1)
+            If Code.Substring(i, 1) = "." Then
+                Code = Code.Remove(i, 1)
                 Exit Do
             End If
             i += 1
         Loop
         ' Adding 13257 until past 123456, then subtracting 34175 only while at or above 820173,
         ' ends between 123457 and 820172: six digits. Example: 1000 plus ten steps gives 133570.
-        Do Until x > 123456
-            x += 13257
+        Do Until Code > 123456
+            Code += 13257
         Loop
-        Do Until x < 820173
-            x -= 34175
+        Do Until Code < 820173
+            Code -= 34175
         Loop
-        Return x
+        Return Code
     End Function
 End Module
