@@ -74,7 +74,7 @@ Public Module Registration
     End Function
 
     Function DecodeHardwareID(ByVal HardwareID As String, ByVal VersionNUmber As String)
-        Dim Code As String = ""
+        Dim Code As String
         Dim i As Integer
         Dim l As Integer
         ' Divides by the first two version digits twice. Example: ID 144000 with version "12"
